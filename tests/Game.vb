@@ -31,7 +31,8 @@ Public Class Game
         End If
     End Sub
 
-    Public Function Backup(Optional ByVal Name As String = "Backup") As String
+    ''' <summary>The folder of that name in the install folder, made if it is missing.</summary>
+    Public Function Subfolder(Optional ByVal Name As String = "Backup") As String
         Return Directory.CreateDirectory(Path.Combine(Folder, Name)).FullName
     End Function
 

@@ -22,8 +22,8 @@ Public Class JobTests
     Public Sub ScanListsTheSavesAndTheBackupsAndEnablesTheButtons()
         Using Game As New Game
             Dim Save = Game.Character("Tyrael", 3, 42)
-            Game.Character("Akara", 1, 7, Game.Backup())
-            Game.Backup("Backup_Safety")
+            Game.Character("Akara", 1, 7, Game.Subfolder())
+            Game.Subfolder("Backup_Safety")
             Game.SetKey(Microsoft.Win32.Registry.ClassesRoot, Game.TeamspeakKey, "", "/bin/true")
             Run(Sub(Main)
                     Assert.Equal("Diablo II: Installed. Character Manager: Ready!", Main.TextBox2.Text)
@@ -60,8 +60,8 @@ Public Class JobTests
                            End Sub, OK)
             Assert.Equal("Success!: Your Diablo II Characters Have Been Safely Backed Up!", Seen(1))
             Assert.Equal(7, Game.Names(Game.SaveFolder).Length)
-            Assert.Equal(Game.Names(Game.SaveFolder), Game.Names(Game.Backup()))
-            Assert.Equal(Game.Names(Game.SaveFolder), Game.Names(Game.Backup("Backup_Safety")))
+            Assert.Equal(Game.Names(Game.SaveFolder), Game.Names(Game.Subfolder()))
+            Assert.Equal(Game.Names(Game.SaveFolder), Game.Names(Game.Subfolder("Backup_Safety")))
         End Using
     End Sub
 
@@ -69,8 +69,8 @@ Public Class JobTests
     Public Sub RestoreCopiesTheBackupOverTheSaveFolder()
         Using Game As New Game
             Game.Character("Tyrael", 3, 42)
-            Dim Backup = Game.Character("Tyrael", 3, 50, Game.Backup())
-            Game.Character("Akara", 1, 7, Game.Backup())
+            Dim Backup = Game.Character("Tyrael", 3, 50, Game.Subfolder())
+            Game.Character("Akara", 1, 7, Game.Subfolder())
             Run(Sub(Main)
                     Main.Button3.PerformClick()
                     Assert.StartsWith("Akara ", Lines(Main.ListBox1)(0))
@@ -96,7 +96,7 @@ Public Class JobTests
     Public Sub OpenFolderHandsTheInstallFolderToExplorer()
         Using Game As New Game
             Dim SearchPath = Environment.GetEnvironmentVariable("PATH")
-            Dim Record = Game.Recorder(Path.Combine(Game.Backup("bin"), "explorer.exe"))
+            Dim Record = Game.Recorder(Path.Combine(Game.Subfolder("bin"), "explorer.exe"))
             Try
                 Environment.SetEnvironmentVariable("PATH", Path.Combine(Game.Folder, "bin") & ":" & SearchPath)
                 Run(Sub(Main) Main.Button4.PerformClick())
@@ -135,14 +135,14 @@ Public Class JobTests
     Public Sub EmergencyRestoreCopiesTheSafetyBackupThenBacksUp()
         Using Game As New Game
             Game.Character("Tyrael", 3, 42)
-            Game.Character("Akara", 1, 7, Game.Backup("Backup_Safety"))
+            Game.Character("Akara", 1, 7, Game.Subfolder("Backup_Safety"))
             Dim Seen = Run(Sub(Main)
                                Main.MenuItem6.PerformClick()
                                Assert.Equal(2, Main.ListBox2.Items.Count)
                            End Sub, OK, OK, OK)
             Assert.Equal("Success!: Your Diablo II Characters Have Been Restored From The Safety Backup!", Seen(2))
             Assert.Equal({"Akara.d2s", "Tyrael.d2s"}, Game.Names(Game.SaveFolder))
-            Assert.Equal({"Akara.d2s", "Tyrael.d2s"}, Game.Names(Game.Backup()))
+            Assert.Equal({"Akara.d2s", "Tyrael.d2s"}, Game.Names(Game.Subfolder()))
         End Using
     End Sub
 
@@ -167,7 +167,7 @@ Public Class JobTests
             For Each Extension In Game.Companions
                 Assert.Equal("Tyrael" & Extension, File.ReadAllText(Path.Combine(Game.SaveFolder, "Izual" & Extension)))
             Next
-            Assert.Contains("Izual.d2s", Game.Names(Game.Backup()))
+            Assert.Contains("Izual.d2s", Game.Names(Game.Subfolder()))
         End Using
     End Sub
 
@@ -181,7 +181,7 @@ Public Class JobTests
                 End Sub, OK, Pick(Tyrael), OK, Type("Izual"), OK, OK)
             Assert.Equal(Game.Companions.Concat({".d2s"}).Select(Function(E) "Izual" & E).OrderBy(Function(N) N), Game.Names(Game.SaveFolder))
             AssertRewritten(Path.Combine(Game.SaveFolder, "Izual.d2s"), "Izual")
-            Assert.Equal(Game.Names(Game.SaveFolder), Game.Names(Game.Backup()))
+            Assert.Equal(Game.Names(Game.SaveFolder), Game.Names(Game.Subfolder()))
         End Using
     End Sub
 
@@ -190,28 +190,28 @@ Public Class JobTests
         Using Game As New Game
             Dim Tyrael = Game.Character("Tyrael", 3, 42, WithCompanions:=True)
             Game.Character("Akara", 1, 7)
-            Game.Character("Tyrael", 3, 42, Game.Backup())
+            Game.Character("Tyrael", 3, 42, Game.Subfolder())
             Dim Seen = Run(Sub(Main)
                                Main.MenuItem27.PerformClick()
                                Assert.StartsWith("Akara ", Main.ListBox1.Items.Cast(Of String)().Single())
                            End Sub, OK, Pick(Tyrael), OK, OK, OK)
             Assert.Contains(Seen, Function(S) S.Contains("'Tyrael', Is A Level  42 Paladin!"))
             Assert.Equal({"Akara.d2s"}, Game.Names(Game.SaveFolder))
-            Assert.Equal({"Akara.d2s"}, Game.Names(Game.Backup()))
+            Assert.Equal({"Akara.d2s"}, Game.Names(Game.Subfolder()))
         End Using
     End Sub
 
     <Fact>
     Public Sub ImportSingleCopiesACharacterUnderItsStoredName()
         Using Game As New Game
-            Dim Picked = Game.Character("Izual", 2, 30, Game.Backup("Elsewhere"), "Old", WithCompanions:=True)
+            Dim Picked = Game.Character("Izual", 2, 30, Game.Subfolder("Elsewhere"), "Old", WithCompanions:=True)
             Run(Sub(Main)
                     Main.MenuItem20.PerformClick()
                     Assert.StartsWith("Izual ", Main.ListBox1.Items.Cast(Of String)().Single())
                 End Sub, OK, Pick(Picked), OK, OK, OK)
             Assert.Equal(File.ReadAllBytes(Picked), File.ReadAllBytes(Path.Combine(Game.SaveFolder, "Izual.d2s")))
             Assert.Equal(7, Game.Names(Game.SaveFolder).Count(Function(N) N.StartsWith("Izual.")))
-            Assert.Equal(Game.Names(Game.SaveFolder), Game.Names(Game.Backup()))
+            Assert.Equal(Game.Names(Game.SaveFolder), Game.Names(Game.Subfolder()))
         End Using
     End Sub
 

@@ -25,7 +25,7 @@ Public Class RuleTests
     <InlineData("..")>
     Public Sub ImportRefusesAStoredNameThatIsNoFileName(ByVal Name As String)
         Using Game As New Game
-            Dim Picked = Game.Character(Name, 2, 30, Game.Backup("Elsewhere"), "Old")
+            Dim Picked = Game.Character(Name, 2, 30, Game.Subfolder("Elsewhere"), "Old")
             Dim Seen = Run(Sub(Main) Main.MenuItem20.PerformClick(), OK, Pick(Picked), OK, OK)
             Assert.Equal(": The Character Name Stored In This File Is Not A Valid File Name!", Seen.Last())
             Assert.Empty(Game.Names(Game.SaveFolder))
@@ -73,8 +73,8 @@ Public Class RuleTests
     Public Sub CancelAtAConfirmationLeavesTheCharactersAlone()
         Using Game As New Game
             Dim Tyrael = Game.Character("Tyrael", 3, 42)
-            Game.Character("Akara", 1, 7, Game.Backup())
-            Game.Character("Akara", 1, 7, Game.Backup("Backup_Safety"))
+            Game.Character("Akara", 1, 7, Game.Subfolder())
+            Game.Character("Akara", 1, 7, Game.Subfolder("Backup_Safety"))
             Run(Sub(Main)
                     Main.Button3.PerformClick()
                     Main.MenuItem6.PerformClick()
