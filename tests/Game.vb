@@ -19,6 +19,7 @@ Public Class Game
     ''' <summary>Folders outside Folder that the test made, deleted by Dispose.</summary>
     Public ReadOnly Made As New List(Of String)
     Private ReadOnly Restores As New List(Of Action)
+    Private WorkingFolder As String
 
     Public Sub New(Optional ByVal Installed As Boolean = True)
         Directory.CreateDirectory(SaveFolder)
@@ -34,6 +35,18 @@ Public Class Game
     ''' <summary>The folder of that name in the install folder, made if it is missing.</summary>
     Public Function Subfolder(Optional ByVal Name As String = "Backup") As String
         Return Directory.CreateDirectory(Path.Combine(Folder, Name)).FullName
+    End Function
+
+    ''' <summary>
+    ''' Makes Folder the working folder, in which Form1 reads the relative "A:\", until Dispose,
+    ''' inserts the floppy stand-in (stubs/insert-floppy) there and returns the disk's export folder.
+    ''' </summary>
+    Public Function Floppy() As String
+        WorkingFolder = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Folder
+        Dim Stubs = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs")
+        Process.Start(Path.GetFullPath(Path.Combine(Stubs, "insert-floppy"))).WaitForExit()
+        Return Path.Combine(Folder, "A:", "Diablo II Character Manager Export")
     End Function
 
     Public Shared Sub SetKey(ByVal Root As RegistryKey, ByVal KeyPath As String, ByVal Name As String, ByVal Value As String)
@@ -141,6 +154,7 @@ Public Class Game
         For Each Restore In Restores
             Restore()
         Next
+        If WorkingFolder IsNot Nothing Then Environment.CurrentDirectory = WorkingFolder
         For Each Gone In Made.Append(Folder)
             If Directory.Exists(Gone) Then Directory.Delete(Gone, True)
         Next

@@ -242,6 +242,37 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub FloppyViewListsTheCharactersOnTheDisk()
+        Using Game As New Game
+            Dim Disk = Game.Floppy()
+            Game.Character("Malah", 5, 61, Disk)
+            Game.Character("Izual", 3, 12, Disk)
+            Dim Viewed As New List(Of String)
+            Run(Sub(Main) Main.MenuItem9.PerformClick(), OK, Look(Viewed))
+            Assert.Equal(2, Viewed.Count)
+            Assert.Contains(Viewed, Function(L) L.StartsWith("Malah           : Druid      : Level 61 : Last Modified "))
+            Assert.Empty(Game.Names(Game.SaveFolder))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FloppyImportCopiesTheDiskIntoTheSaveFolderThenBacksUp()
+        Using Game As New Game
+            Dim Disk = Game.Floppy()
+            Game.Character("Malah", 5, 61, Disk, WithCompanions:=True)
+            Game.Character("Tyrael", 3, 42)
+            Run(Sub(Main)
+                    Main.MenuItem18.PerformClick()
+                    Assert.StartsWith("Malah ", Lines(Main.ListBox1)(0))
+                    Assert.Equal(2, Main.ListBox2.Items.Count)
+                End Sub, OK, OK, OK)
+            Assert.Equal(Game.Names(Disk).Append("Tyrael.d2s"), Game.Names(Game.SaveFolder))
+            Assert.Equal(Game.Names(Game.SaveFolder), Game.Names(Game.Subfolder()))
+            Assert.Equal(Game.Names(Game.SaveFolder), Game.Names(Game.Subfolder("Backup_Safety")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AboutShowsTheNameAndVersion()
         Using New Game
             Dim Seen = Run(Sub(Main) Main.MenuItem3.PerformClick(), OK)
