@@ -81,7 +81,7 @@ Public Class Form1
     ''' Blocks the UI thread for the given milliseconds. It provides the short pauses that keep
     ''' progress text readable.
     ''' </summary>
-    Public Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Long)
+    Public Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim RegKey As Microsoft.Win32.RegistryKey
@@ -146,9 +146,10 @@ Public Class Form1
             Catch RegScanError As Exception
                 LaunchMode = "0"
             End Try
-            ' A missing value is written back as "0" so later starts find it. A failed write is
-            ' ignored.
+            ' A missing value is taken as "0" and written back so later starts find it. A failed
+            ' write is ignored.
             If LaunchMode = "Not Found" Then
+                LaunchMode = "0"
                 Try
                     RegKey.SetValue("LaunchMode", "0")
                     RegKey.Flush()
@@ -456,7 +457,7 @@ Public Class Form1
     ''' </summary>
     Private Declare Function GetDiskFreeSpaceEx Lib "kernel32" _
         Alias "GetDiskFreeSpaceExA" (ByVal LpDirectoryName As String, ByRef LpFreeBytesAvailableToCaller As Long, _
-        ByRef LpTotalNumberOfBytes As Long, ByRef LpTotalNumberOfFreeBytes As Long) As Long
+        ByRef LpTotalNumberOfBytes As Long, ByRef LpTotalNumberOfFreeBytes As Long) As Integer
 
     ''' <summary>
     ''' Returns the total free bytes on the volume holding Drive (the last out value), not the
@@ -1028,12 +1029,13 @@ Public Class Form1
                 Loop
                 ChrClass = Choose(ByteValues(40) + 1, "Amazon", "Sorceress", "Necromancer", "Paladin", "Barbarian", "Druid", "Assassin")
                 ChrLevel = Str(ByteValues(43))
-                ' The entry is added before confirmation. The whole list is rebuilt after a
-                ' successful import.
+                ' The entry is added before confirmation and taken out again when the import does
+                ' not go ahead. The whole list is rebuilt after a successful import.
                 ListBox1.Items.Add(ChrName.PadRight(15, " ") & " : " & ChrClass.PadRight(11, " ") & ": Level" & ChrLevel.PadRight(3, " ") & " : Last Modified " & LModified)
                 Dim ConfirmationString As String
                 ConfirmationString = "You Chose To Import File " & OpenFileDialog1.FileName & vbNewLine & "'" & ChrName & "', Is A Level " & ChrLevel & " " & ChrClass & "! (Last Modified: " & LModified & ")" & vbNewLine & "Are You Sure You Want To Continue With This Character Import?"
                 Result = MessageBox.Show(ConfirmationString, "Import A Single Character (Confirmation)", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
+                If Result <> 1 Or Not IsValidFileName(ChrName) Then ListBox1.Items.RemoveAt(ListBox1.Items.Count - 1)
                 If Result = 1 Then
                     ' The target file name comes from the name stored inside the file, not from
                     ' the picked file, and is appended to SavePath. Names containing path
@@ -1128,12 +1130,13 @@ Public Class Form1
                 ' or underscore at either end, and at most one dash or one underscore in total,
                 ' never one of each. All other characters must be A-Z in either case, and no .d2s
                 ' of that name may already exist in SavePath. InputBox returns an empty string on
-                ' Cancel, which fails the length test, so Cancel brings the prompt back.
+                ' Cancel, which ends the rename with nothing changed.
                 Do
                     ' Result is reused as the loop flag. True is stored as -1 in the Integer, and
                     ' the Until test compares it against True again.
                     Result = False
                     S = InputBox("You Can Now Edit The Diablo II Player Name." & vbNewLine & "Use 2-15 Characters, Containing Only Upper And Lower Case Letters (A-Z), With The Possible Addition Of One Dash ( - ) Or Underscore ( _ ) As Long As It Is Not The First Or Last Character Of The Name.", "Rename Diablo II Character", S)
+                    If S = "" Then Exit Sub
                     If (S.Length >= 2) And (S.Length <= 15) Then
                         If (S.Substring(0, 1) <> "-") And (S.Substring(0, 1) <> "_") And (S.Substring(S.Length - 1, 1) <> "-") And (S.Substring(S.Length - 1, 1) <> "_") Then
                             Dim Dashes As Integer = 0
@@ -1325,11 +1328,12 @@ Public Class Form1
                     S = S + Chr(ByteValues(Scan))
                     Scan = Scan + 1
                 Loop
-                ' These are the same name rules as the rename prompt, and Cancel also brings this
-                ' prompt back.
+                ' These are the same name rules as the rename prompt, and Cancel also ends the
+                ' copy with nothing changed.
                 Do
                     Result = False
                     S = InputBox("You Can Now Edit The Diablo II Player Name." & vbNewLine & "Use 2-15 Characters, Containing Only Upper And Lower Case Letters (A-Z), With The Possible Addition Of One Dash ( - ) Or Underscore ( _ ) As Long As It Is Not The First Or Last Character Of The Name.", "Clone Diablo II Character", S)
+                    If S = "" Then Exit Sub
                     If (S.Length >= 2) And (S.Length <= 15) Then
                         If (S.Substring(0, 1) <> "-") And (S.Substring(0, 1) <> "_") And (S.Substring(S.Length - 1, 1) <> "-") And (S.Substring(S.Length - 1, 1) <> "_") Then
                             Dim Dashes As Integer = 0

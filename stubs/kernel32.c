@@ -6,16 +6,16 @@
 #include <sys/statvfs.h>
 #include <time.h>
 
-/* Declare Sub Sleep (ByVal dwMilliseconds As Long): VB's Long is 64 bits. */
-void Sleep(int64_t milliseconds)
+/* Sleep (DWORD dwMilliseconds), declared with a 32-bit Integer. */
+void Sleep(uint32_t milliseconds)
 {
     struct timespec wait = { milliseconds / 1000, (milliseconds % 1000) * 1000000L };
     nanosleep(&wait, NULL);
 }
 
-/* Fills the byte counts of the volume that holds dir and returns nonzero; 0 when the path
- * can't be read. */
-int64_t GetDiskFreeSpaceExA(const char *dir, int64_t *availableToCaller, int64_t *total, int64_t *totalFree)
+/* Fills the byte counts of the volume that holds dir and returns a nonzero BOOL (32 bits); 0 when
+ * the path can't be read. */
+int GetDiskFreeSpaceExA(const char *dir, int64_t *availableToCaller, int64_t *total, int64_t *totalFree)
 {
     char path[4096];
     struct statvfs volume;

@@ -13,10 +13,24 @@ Public Class RuleTests
             Dim Tyrael = Game.Character("Tyrael", 3, 42)
             Game.Character("Akara", 1, 7)
             Dim Refused = {"A", "Abcdefghijklmnop", "-Abc", "_Abc", "Abc-", "Abc_", "Ab-c-d", "Ab_c_d", "Ab-c_d", "Ab1c", "Ab c", "Akara"}
-            Dim Answers = {OK, Pick(Tyrael), OK, Cancel}.Concat(Refused.Select(Function(Name) Type(Name))).Concat({Type("Iz-ual"), OK, OK})
+            Dim Answers = {OK, Pick(Tyrael), OK}.Concat(Refused.Select(Function(Name) Type(Name))).Concat({Type("Iz-ual"), OK, OK})
             Dim Seen = Run(Sub(Main) Call If(Job = "Clone", Main.MenuItem28, Main.MenuItem26).PerformClick(), Answers.ToArray())
-            Assert.Equal(Refused.Length + 2, Seen.Where(Function(S) S.StartsWith(Job & " Diablo II Character:")).Count())
+            Assert.Equal(Refused.Length + 1, Seen.Where(Function(S) S.StartsWith(Job & " Diablo II Character:")).Count())
             Assert.True(File.Exists(Path.Combine(Game.SaveFolder, "Iz-ual.d2s")))
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("Clone")>
+    <InlineData("Rename")>
+    Public Sub CancelAtTheNamePromptLeavesTheSaveFolderAsItWas(ByVal Job As String)
+        Using Game As New Game
+            Dim Tyrael = Game.Character("Tyrael", 3, 42, WithCompanions:=True)
+            Dim Before = Game.Names(Game.SaveFolder)
+            Dim Original = File.ReadAllBytes(Tyrael)
+            Run(Sub(Main) Call If(Job = "Clone", Main.MenuItem28, Main.MenuItem26).PerformClick(), OK, Pick(Tyrael), OK, Cancel)
+            Assert.Equal(Before, Game.Names(Game.SaveFolder))
+            Assert.Equal(Original, File.ReadAllBytes(Tyrael))
         End Using
     End Sub
 
