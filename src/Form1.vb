@@ -1035,13 +1035,13 @@ Public Class Form1
                 Dim ConfirmationString As String
                 ConfirmationString = "You Chose To Import File " & OpenFileDialog1.FileName & vbNewLine & "'" & ChrName & "', Is A Level " & ChrLevel & " " & ChrClass & "! (Last Modified: " & LModified & ")" & vbNewLine & "Are You Sure You Want To Continue With This Character Import?"
                 Result = MessageBox.Show(ConfirmationString, "Import A Single Character (Confirmation)", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-                If Result <> 1 Or Not IsValidFileName(ChrName) Then ListBox1.Items.RemoveAt(ListBox1.Items.Count - 1)
                 If Result = 1 Then
                     ' The target file name comes from the name stored inside the file, not from
                     ' the picked file, and is appended to SavePath. Names containing path
                     ' characters, or equal to "." or "..", are therefore refused.
                     If Not IsValidFileName(ChrName) Then
                         MessageBox.Show("The Character Name Stored In This File Is Not A Valid File Name!")
+                        ListBox1.Items.RemoveAt(ListBox1.Items.Count - 1)
                         Exit Sub
                     End If
                     Cursor.Current = Cursors.WaitCursor
@@ -1077,6 +1077,8 @@ Public Class Form1
                         sNextFile = Dir()
                     Loop
                     BackupChars()
+                Else
+                    ListBox1.Items.RemoveAt(ListBox1.Items.Count - 1)
                 End If
             End If
         End If
