@@ -582,8 +582,7 @@ Public Class Form1
         Dim Result As Integer
         MsgToDisplay = "Are You Sure You Want To Restore Your Characters?"
         Result = MessageBox.Show(MsgToDisplay, "Confirm Restore", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-        ' 1 is the value of DialogResult.OK.
-        If Result = 1 Then
+        If Result = DialogResult.OK Then
             ListBox1.Items.Clear()
             ListBox1.Items.Add("[Restoring From Backup] . . .")
             ' Copies the backup over the save folder with overwrite. Characters in the save folder
@@ -632,7 +631,7 @@ Public Class Form1
         Dim Result As Integer
         MsgToDisplay = "Caution: This Will Restore Your Characters From The Emergency Backup!" & vbNewLine & "A Second Safety Backup Is Made Everytime You Make A Normal Backup." & vbNewLine & "You Should Only Use This If Your Normal Backup Has Been Corrupt Or Lost," & vbNewLine & "And/Or Your Current Game Characters Have Been Corrupt Or Lost." & vbNewLine & "A New Fresh Backup (And Safety) Will Also Be Made, If You Continue." & vbNewLine & "Are You Sure You Want To Restore Your Characters From The Safety Backup?"
         Result = MessageBox.Show(MsgToDisplay, "Confirm Emergency Restore", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-        If Result = 1 Then
+        If Result = DialogResult.OK Then
             ListBox1.Items.Clear()
             ListBox1.Items.Add("[Restoring From Emergency Backup!] . . .")
             CopyDirectory(InstallPath & "\Backup_Safety", SavePath, True)
@@ -728,7 +727,7 @@ Public Class Form1
             ' again.
             Do
                 Result = MessageBox.Show(MsgToDisplay, "Export Characters (To Floppy)", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-                If Result = 1 Then
+                If Result = DialogResult.OK Then
                     Cursor.Current = Cursors.WaitCursor
                     SaveFolderSize = GetFolderSize(SavePath, True)
                     DiskFreeSpace = GetFreeSpace("A:\")
@@ -741,8 +740,8 @@ Public Class Form1
                     ' Sizes are bytes / 1024, shown with two decimals by the "F" format.
                     MessageBox.Show("The Size Of Your Current Character Folder Is: " & (GetFolderSize(SavePath, True) / 1024).ToString("F") & " KBytes." & vbNewLine & "The Free Space On Your Floppy Disk Is " & (DiskFreeSpace / 1024).ToString("F") & " KBytes." & vbNewLine & vbNewLine & ReportOutput, "Disk Space Report:")
                 End If
-            Loop Until Result <> 1 Or DiskFreeSpace >= SaveFolderSize
-            If Result = 1 Then
+            Loop Until Result <> DialogResult.OK Or DiskFreeSpace >= SaveFolderSize
+            If Result = DialogResult.OK Then
                 Cursor.Current = Cursors.WaitCursor
                 Dim OriginalExportBackup As New DirectoryInfo("A:\Diablo II Character Manager Export")
                 ' The old export folder is deleted first so the disk holds exactly the current
@@ -766,7 +765,7 @@ Public Class Form1
         Dim Result As Integer
         MsgToDisplay = "Please Insert Your Previously Made Export Floppy!" & vbNewLine & "Make Sure The Disk Is Inserted Before You Click OK." & vbNewLine & "Any Characters On The Floppy That Exist In Your" & vbNewLine & "Diablo II Current Characters Folder Will Be Overwritten." & vbNewLine & "After The Import, A New Fresh Backup (And Safety)" & vbNewLine & "Will Also Be Made On Your Hard Disk!" & vbNewLine & "Are You Sure You Want Continue?"
         Result = MessageBox.Show(MsgToDisplay, "Import Characters (From Floppy)", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-        If Result = 1 Then
+        If Result = DialogResult.OK Then
             Dim OriginalImportBackup As New DirectoryInfo("A:\Diablo II Character Manager Export")
             If OriginalImportBackup.Exists Then
                 Cursor.Current = Cursors.WaitCursor
@@ -820,7 +819,7 @@ Public Class Form1
         Dim Result As Integer
         MsgToDisplay = "Please Insert Your Previously Made Export Floppy." & vbNewLine & "Make Sure The Disk Is Inserted Before You Click OK." & vbNewLine & "This Will List Information Stored On Your Floppy Only." & vbNewLine & "There Is No 'Last Modified Time' Information Available!" & vbNewLine & "Are You Sure You Want Continue?"
         Result = MessageBox.Show(MsgToDisplay, "View Characters (Stored On Floppy)", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-        If Result = 1 Then
+        If Result = DialogResult.OK Then
             Dim OriginalExportBackup As New DirectoryInfo("A:\Diablo II Character Manager Export\")
             If OriginalExportBackup.Exists Then
                 Cursor.Current = Cursors.WaitCursor
@@ -863,7 +862,7 @@ Public Class Form1
         If OriginalBackup.Exists Then
             Do
                 Result = MessageBox.Show(MsgToDisplay, "Export Characters (To USB Stick)", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-                If Result = 1 Then
+                If Result = DialogResult.OK Then
                     Dim Browser As New FolderBrowserDialog()
                     With Browser
                         .RootFolder = Environment.SpecialFolder.MyComputer
@@ -886,8 +885,8 @@ Public Class Form1
                     ' size stays in KB.
                     MessageBox.Show("The Size Of Your Current Character Folder Is: " & (GetFolderSize(SavePath, True) / 1024).ToString("F") & " KBytes." & vbNewLine & "The Free Space On Your USB Stick Is " & (DiskFreeSpace / (1024 * 1024)).ToString("F") & " MBytes." & vbNewLine & vbNewLine & ReportOutput, "Disk Space Report:")
                 End If
-            Loop Until Result <> 1 Or DiskFreeSpace >= SaveFolderSize
-            If Result = 1 Then
+            Loop Until Result <> DialogResult.OK Or DiskFreeSpace >= SaveFolderSize
+            If Result = DialogResult.OK Then
                 Cursor.Current = Cursors.WaitCursor
                 Dim OriginalExportBackup As New DirectoryInfo(Destl & "Diablo II Character Manager Export")
                 If OriginalExportBackup.Exists Then
@@ -912,7 +911,7 @@ Public Class Form1
         Dim Destl As String = ""
         MsgToDisplay = "Please Insert Your Previously Made Backup On A USB Stick!" & vbNewLine & "Make Sure The Disk Is Inserted Before You Click OK." & vbNewLine & "Any Characters On The USB Stick That Exist In Your" & vbNewLine & "Diablo II Current Characters Folder Will Be Overwritten." & vbNewLine & "After The Import, A New Fresh Backup (And Safety)" & vbNewLine & "Will Also Be Made On Your Hard Disk!" & vbNewLine & "Are You Sure You Want Continue?"
         Result = MessageBox.Show(MsgToDisplay, "Import Characters (From USB Stick)", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-        If Result = 1 Then
+        If Result = DialogResult.OK Then
             Dim Browser As New FolderBrowserDialog()
             With Browser
                 .RootFolder = Environment.SpecialFolder.MyComputer
@@ -969,7 +968,7 @@ Public Class Form1
         Dim Form5 As New Form5
         MsgToDisplay = "Please Insert Your Previously Made Backup On A USB Stick!" & vbNewLine & "Make Sure The Disk Is Inserted Before You Click OK." & vbNewLine & "This Will List Information Stored On Your USB Stick Only." & vbNewLine & "There Is No 'Last Modified Time' Information Available!" & vbNewLine & "Are You Sure You Want Continue?"
         Result = MessageBox.Show(MsgToDisplay, "View Characters (Stored On USB Stick)", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-        If Result = 1 Then
+        If Result = DialogResult.OK Then
             Dim Browser As New FolderBrowserDialog()
             With Browser
                 .RootFolder = Environment.SpecialFolder.MyComputer
@@ -1012,7 +1011,7 @@ Public Class Form1
         Dim Result As Integer
         MsgToDisplay = "Caution: This Will Allow You To Import A Single Character!" & vbNewLine & "You Will Be Asked To Browse To A Folder And Select" & vbNewLine & "The Actual Character That You Want To Import." & vbNewLine & "Any Current Existing Character Will Get Overwritten!" & vbNewLine & "Are You Sure You Want To Proceed?"
         Result = MessageBox.Show(MsgToDisplay, "Import A Single Character (From Folder)", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-        If Result = 1 Then
+        If Result = DialogResult.OK Then
             Dim ChrName As String
             Dim Scan As Integer
             OpenFileDialog1.Filter = "Diablo II Character Files (*.d2s)|*.d2s"
@@ -1035,7 +1034,7 @@ Public Class Form1
                 Dim ConfirmationString As String
                 ConfirmationString = "You Chose To Import File " & OpenFileDialog1.FileName & vbNewLine & "'" & ChrName & "', Is A Level " & ChrLevel & " " & ChrClass & "! (Last Modified: " & LModified & ")" & vbNewLine & "Are You Sure You Want To Continue With This Character Import?"
                 Result = MessageBox.Show(ConfirmationString, "Import A Single Character (Confirmation)", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-                If Result = 1 Then
+                If Result = DialogResult.OK Then
                     ' The target file name comes from the name stored inside the file, not from
                     ' the picked file, and is appended to SavePath. Names containing path
                     ' characters, or equal to "." or "..", are therefore refused.
@@ -1114,7 +1113,7 @@ Public Class Form1
         Dim VirtualByte As Integer = 0
         MsgToDisplay = "Caution: This Will Allow You To Rename A Diablo II Character!" & vbNewLine & "You Will Be Asked To Select The Filename Of Your Character." & vbNewLine & "Are You Sure You Want To Proceed?"
         Result = MessageBox.Show(MsgToDisplay, "Rename A Current Diablo II Character", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-        If Result = 1 Then
+        If Result = DialogResult.OK Then
             OpenFileDialog1.Filter = "Diablo II Character Files (*.d2s)|*.d2s"
             OpenFileDialog1.InitialDirectory = SavePath
             If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
@@ -1316,7 +1315,7 @@ Public Class Form1
         Dim VirtualByte As Integer = 0
         MsgToDisplay = "Caution: This Will Allow You To Copy A Diablo II Character!" & vbNewLine & "You Will Be Asked To Select The Filename Of The Character You Want To Clone." & vbNewLine & "Are You Sure You Want To Proceed?"
         Result = MessageBox.Show(MsgToDisplay, "Copy A Current Diablo II Character", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-        If Result = 1 Then
+        If Result = DialogResult.OK Then
             OpenFileDialog1.Filter = "Diablo II Character Files (*.d2s)|*.d2s"
             OpenFileDialog1.InitialDirectory = SavePath
             If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
@@ -1475,7 +1474,7 @@ Public Class Form1
         Dim Result As Integer
         MsgToDisplay = "Caution: This Will Allow You To Delete A Single Character!" & vbNewLine & "You Will Be Asked To Browse To And Select" & vbNewLine & "The Actual Character That You Want To Delete." & vbNewLine & "Are You Sure You Want To Proceed?"
         Result = MessageBox.Show(MsgToDisplay, "Delete A Current Diablo II Character", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-        If Result = 1 Then
+        If Result = DialogResult.OK Then
             Dim ChrName As String
             Dim Scan As Integer
             OpenFileDialog1.Filter = "Diablo II Character Files (*.d2s)|*.d2s"
@@ -1496,7 +1495,7 @@ Public Class Form1
                 Dim ConfirmationString As String
                 ConfirmationString = "You Chose To Delete File " & OpenFileDialog1.FileName & vbNewLine & "'" & ChrName & "', Is A Level " & ChrLevel & " " & ChrClass & "! (Last Modified: " & LModified & ")" & vbNewLine & "Are You Sure You Want To Continue With The Termination?"
                 Result = MessageBox.Show(ConfirmationString, "Delete A Single Character (Confirmation)", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-                If Result = 1 Then
+                If Result = DialogResult.OK Then
                     Cursor.Current = Cursors.WaitCursor
                     ' Every file sharing the selected base name is deleted, whatever name is
                     ' stored inside the file.
