@@ -43,7 +43,7 @@ Public Class Form1
     ''' 49 elements, indexes 0 to 48. Reads fill at most 0 to 47, so index 48 stays zero and serves
     ''' as a stop for the name scan.
     ''' </summary>
-    Public ByteValues(48) As Byte
+    Public ByteValues(BlockSize) As Byte
     ''' <summary>
     ''' Whole-file buffer used by rename and copy while the name and checksum are rewritten.
     ''' </summary>
