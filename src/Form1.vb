@@ -1102,7 +1102,7 @@ Public Class Form1
     Private Sub MenuItem26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem26.Click
         Dim Result As Integer
         Dim S As String
-        Dim K1 As String
+        Dim UpperChar As String
         Dim Scan As Integer
         Dim Carryover As Byte = 0
         Dim BinChar1 As Integer = 0
@@ -1142,7 +1142,7 @@ Public Class Form1
                         If (S.Substring(0, 1) <> "-") And (S.Substring(0, 1) <> "_") And (S.Substring(S.Length - 1, 1) <> "-") And (S.Substring(S.Length - 1, 1) <> "_") Then
                             Dim Dashes As Integer = 0
                             Dim Underscores As Integer = 0
-                            Dim DashLine As Integer = 0
+                            Dim InvalidChars As Integer = 0
                             For Scan = 1 To S.Length
                                 If S.Substring(Scan - 1, 1) = "-" Then Dashes += 1
                                 If S.Substring(Scan - 1, 1) = "_" Then Underscores += 1
@@ -1154,12 +1154,12 @@ Public Class Form1
                                     ' Upper-casing lets a single A-to-Z range check cover
                                     ' lower-case letters too. Dash and underscore are exempt here
                                     ' because their count was checked above.
-                                    K1 = S.Substring(Scan - 1, 1).ToUpper
-                                    If ((K1 < "A") Or (K1 > "Z")) And (K1 <> "-") And (K1 <> "_") Then DashLine += 1
+                                    UpperChar = S.Substring(Scan - 1, 1).ToUpper
+                                    If ((UpperChar < "A") Or (UpperChar > "Z")) And (UpperChar <> "-") And (UpperChar <> "_") Then InvalidChars += 1
                                 Next
                                 ' The existence test keeps the new name from landing on another
                                 ' character's files.
-                                If (DashLine = 0) And (Not IO.File.Exists(SavePath & S & ".d2s")) Then Result = True
+                                If (InvalidChars = 0) And (Not IO.File.Exists(SavePath & S & ".d2s")) Then Result = True
                             End If
                         End If
                     End If
@@ -1304,7 +1304,7 @@ Public Class Form1
     Private Sub MenuItem28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem28.Click
         Dim Result As Integer
         Dim S As String
-        Dim K1 As String
+        Dim UpperChar As String
         Dim Scan As Integer
         Dim Carryover As Byte = 0
         Dim BinChar1 As Integer = 0
@@ -1339,19 +1339,19 @@ Public Class Form1
                         If (S.Substring(0, 1) <> "-") And (S.Substring(0, 1) <> "_") And (S.Substring(S.Length - 1, 1) <> "-") And (S.Substring(S.Length - 1, 1) <> "_") Then
                             Dim Dashes As Integer = 0
                             Dim Underscores As Integer = 0
-                            Dim DashLine As Integer = 0
+                            Dim InvalidChars As Integer = 0
                             For Scan = 1 To S.Length
                                 If S.Substring(Scan - 1, 1) = "-" Then Dashes += 1
                                 If S.Substring(Scan - 1, 1) = "_" Then Underscores += 1
                             Next
                             If (Dashes = 0 And Underscores = 0) Or (Dashes = 1 And Underscores = 0) Or (Dashes = 0 And Underscores = 1) Then
                                 For Scan = 1 To S.Length
-                                    K1 = S.Substring(Scan - 1, 1).ToUpper
-                                    If ((K1 < "A") Or (K1 > "Z")) And (K1 <> "-") And (K1 <> "_") Then DashLine += 1
+                                    UpperChar = S.Substring(Scan - 1, 1).ToUpper
+                                    If ((UpperChar < "A") Or (UpperChar > "Z")) And (UpperChar <> "-") And (UpperChar <> "_") Then InvalidChars += 1
                                 Next
                                 ' The new name must not exist yet, which is what lets the
                                 ' File.Copy below run without overwrite.
-                                If (DashLine = 0) And (Not IO.File.Exists(SavePath & S & ".d2s")) Then Result = True
+                                If (InvalidChars = 0) And (Not IO.File.Exists(SavePath & S & ".d2s")) Then Result = True
                             End If
                         End If
                     End If
