@@ -1167,11 +1167,11 @@ Public Class Form1
                 Cursor.Current = Cursors.WaitCursor
                 ' The whole file is read, because the checksum covers all of it. BufferFsize holds
                 ' its length.
-                Dim MapFile As New System.IO.FileStream(OpenFileDialog1.FileName, IO.FileMode.Open, IO.FileAccess.Read)
-                Dim MReader As New IO.BinaryReader(MapFile)
-                BufferFsize = MapFile.Length
-                ByteBuffer = MReader.ReadBytes(BufferFsize)
-                MReader.Close()
+                Dim ChrStream As New System.IO.FileStream(OpenFileDialog1.FileName, IO.FileMode.Open, IO.FileAccess.Read)
+                Dim ChrReader As New IO.BinaryReader(ChrStream)
+                BufferFsize = ChrStream.Length
+                ByteBuffer = ChrReader.ReadBytes(BufferFsize)
+                ChrReader.Close()
 
                 ' --------------- Write New Name Into Byte Array --------------
 
@@ -1254,12 +1254,12 @@ Public Class Form1
 
                 ' ------------------- Save Modifications ----------------------
 
-                Dim MapFileModify As New System.IO.FileStream(OpenFileDialog1.FileName, IO.FileMode.Open, IO.FileAccess.Write)
+                Dim ChrEditStream As New System.IO.FileStream(OpenFileDialog1.FileName, IO.FileMode.Open, IO.FileAccess.Write)
                 ' The buffer is exactly as long as the file, so writing it from the start with
                 ' FileMode.Open replaces every byte and nothing needs truncating.
-                Dim MWriter As New IO.BinaryWriter(MapFileModify)
-                MWriter.Write(ByteBuffer)
-                MWriter.Close()
+                Dim ChrWriter As New IO.BinaryWriter(ChrEditStream)
+                ChrWriter.Write(ByteBuffer)
+                ChrWriter.Close()
 
                 ' The .d2s is rewritten under its old name first and only then renamed, so the
                 ' name inside the file and the file name match. Dropping four characters removes
@@ -1360,11 +1360,11 @@ Public Class Form1
                 ' The source is copied first and only the copy is patched, so the selected
                 ' character stays unchanged.
                 IO.File.Copy(OpenFileDialog1.FileName, SavePath & S & ".d2s")
-                Dim MapFile As New System.IO.FileStream(SavePath & S & ".d2s", IO.FileMode.Open, IO.FileAccess.Read)
-                Dim MReader As New IO.BinaryReader(MapFile)
-                BufferFsize = MapFile.Length
-                ByteBuffer = MReader.ReadBytes(BufferFsize)
-                MReader.Close()
+                Dim ChrStream As New System.IO.FileStream(SavePath & S & ".d2s", IO.FileMode.Open, IO.FileAccess.Read)
+                Dim ChrReader As New IO.BinaryReader(ChrStream)
+                BufferFsize = ChrStream.Length
+                ByteBuffer = ChrReader.ReadBytes(BufferFsize)
+                ChrReader.Close()
 
                 ' --------------- Write New Name Into Byte Array --------------
 
@@ -1427,11 +1427,11 @@ Public Class Form1
 
                 ' ------------------- Save Modifications ----------------------
 
-                Dim MapFileModify As New System.IO.FileStream(SavePath & S & ".d2s", IO.FileMode.Open, IO.FileAccess.Write)
+                Dim ChrEditStream As New System.IO.FileStream(SavePath & S & ".d2s", IO.FileMode.Open, IO.FileAccess.Write)
                 ' The buffer length equals the file length, so this overwrite replaces every byte.
-                Dim MWriter As New IO.BinaryWriter(MapFileModify)
-                MWriter.Write(ByteBuffer)
-                MWriter.Close()
+                Dim ChrWriter As New IO.BinaryWriter(ChrEditStream)
+                ChrWriter.Write(ByteBuffer)
+                ChrWriter.Close()
 
                 ' Companion files are copied under the new name. The .d2s is not in this list
                 ' because it was already written above.
