@@ -464,12 +464,12 @@ Public Class Form1
     ''' amount available to the current user. Throws when the call fails.
     ''' </summary>
     Public Function GetFreeSpace(ByVal Drive As String) As Long
-        Dim i As Long, x As Long, y As Long, z As Long
+        Dim Succeeded As Long, TotalFreeBytes As Long, TotalBytes As Long, FreeBytesAvailable As Long
 
-        i = GetDiskFreeSpaceEx(Drive, z, y, x)
+        Succeeded = GetDiskFreeSpaceEx(Drive, FreeBytesAvailable, TotalBytes, TotalFreeBytes)
 
-        If i > 0 Then
-            Return x
+        If Succeeded > 0 Then
+            Return TotalFreeBytes
         Else
             Throw New System.Exception("Invalid or unreadable drive.")
         End If
