@@ -856,7 +856,7 @@ Public Class Form1
         Dim DiskFreeSpace As Long
         Dim SaveFolderSize As Long
         Dim ReportOutput As String
-        Dim Destl As String = ""
+        Dim UsbDrive As String = ""
         Dim OriginalBackup As New DirectoryInfo(SavePath)
         MsgToDisplay = "Please Insert A USB Memory Stick Before You Click OK!" & vbNewLine & "You Need To Have A Certain Amount Of Free Space On It." & vbNewLine & "This Will Be Checked For When You Click OK." & vbNewLine & "Are You Sure You Want Continue?"
         If OriginalBackup.Exists Then
@@ -869,12 +869,12 @@ Public Class Form1
                         .Description = "Click The Drive Letter Of Your USB Stick Below Then Click OK" & vbNewLine & "There is no need to select a folder, the drive letter will do!"
                         ' Only the first three characters of the chosen path are kept, so any
                         ' folder reduces to its drive root: "E:\Games\D2" gives "E:\". If the
-                        ' dialog is cancelled, Destl stays "".
-                        If (.ShowDialog = System.Windows.Forms.DialogResult.OK) Then Destl = .SelectedPath.Substring(0, 3)
+                        ' dialog is cancelled, UsbDrive stays "".
+                        If (.ShowDialog = System.Windows.Forms.DialogResult.OK) Then UsbDrive = .SelectedPath.Substring(0, 3)
                     End With
                     Cursor.Current = Cursors.WaitCursor
                     SaveFolderSize = GetFolderSize(SavePath, True)
-                    DiskFreeSpace = GetFreeSpace(Destl)
+                    DiskFreeSpace = GetFreeSpace(UsbDrive)
                     If SaveFolderSize > DiskFreeSpace Then
                         ReportOutput = "Please Insert Another USB Stick, Or Free Some Space Up On It!"
                     Else
@@ -888,13 +888,13 @@ Public Class Form1
             Loop Until Result <> DialogResult.OK Or DiskFreeSpace >= SaveFolderSize
             If Result = DialogResult.OK Then
                 Cursor.Current = Cursors.WaitCursor
-                Dim OriginalExportBackup As New DirectoryInfo(Destl & "Diablo II Character Manager Export")
+                Dim OriginalExportBackup As New DirectoryInfo(UsbDrive & "Diablo II Character Manager Export")
                 If OriginalExportBackup.Exists Then
                     ' The old export folder is deleted first so the stick holds exactly the
                     ' current characters.
-                    DeleteFolder(Destl & "Diablo II Character Manager Export")
+                    DeleteFolder(UsbDrive & "Diablo II Character Manager Export")
                 End If
-                CopyDirectory(SavePath, Destl & "Diablo II Character Manager Export", True)
+                CopyDirectory(SavePath, UsbDrive & "Diablo II Character Manager Export", True)
                 Cursor.Current = Cursors.Default
                 MessageBox.Show("Your Diablo II Characters Have Been Safely Backed Up." & vbNewLine & "You Can Now Remove The USB Disk, if you want!", "Success!")
             End If
@@ -908,7 +908,7 @@ Public Class Form1
     Private Sub MenuItem25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem25.Click
         Dim MsgToDisplay As String
         Dim Result As Integer
-        Dim Destl As String = ""
+        Dim UsbDrive As String = ""
         MsgToDisplay = "Please Insert Your Previously Made Backup On A USB Stick!" & vbNewLine & "Make Sure The Disk Is Inserted Before You Click OK." & vbNewLine & "Any Characters On The USB Stick That Exist In Your" & vbNewLine & "Diablo II Current Characters Folder Will Be Overwritten." & vbNewLine & "After The Import, A New Fresh Backup (And Safety)" & vbNewLine & "Will Also Be Made On Your Hard Disk!" & vbNewLine & "Are You Sure You Want Continue?"
         Result = MessageBox.Show(MsgToDisplay, "Import Characters (From USB Stick)", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
         If Result = DialogResult.OK Then
@@ -916,13 +916,13 @@ Public Class Form1
             With Browser
                 .RootFolder = Environment.SpecialFolder.MyComputer
                 .Description = "Click The Drive Letter Of Your USB Stick Below Then Click OK" & vbNewLine & "There is no need to select a folder, the drive letter will do!"
-                If (.ShowDialog = System.Windows.Forms.DialogResult.OK) Then Destl = .SelectedPath.Substring(0, 3)
+                If (.ShowDialog = System.Windows.Forms.DialogResult.OK) Then UsbDrive = .SelectedPath.Substring(0, 3)
             End With
-            Dim OriginalImportBackup As New DirectoryInfo(Destl & "Diablo II Character Manager Export")
+            Dim OriginalImportBackup As New DirectoryInfo(UsbDrive & "Diablo II Character Manager Export")
             If OriginalImportBackup.Exists Then
                 Cursor.Current = Cursors.WaitCursor
                 ' Merges into the save folder with overwrite. Characters not on the stick stay.
-                CopyDirectory(Destl & "Diablo II Character Manager Export", SavePath, True)
+                CopyDirectory(UsbDrive & "Diablo II Character Manager Export", SavePath, True)
                 Cursor.Current = Cursors.Default
                 MessageBox.Show("Your Diablo II Characters Have Been Imported." & vbNewLine & "You Can Now Remove The USB Disk, if you want!")
                 ListBox1.Items.Clear()
@@ -964,7 +964,7 @@ Public Class Form1
     Private Sub MenuItem30_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem30.Click
         Dim MsgToDisplay As String
         Dim Result As Integer
-        Dim Destl As String = ""
+        Dim UsbDrive As String = ""
         Dim Form5 As New Form5
         MsgToDisplay = "Please Insert Your Previously Made Backup On A USB Stick!" & vbNewLine & "Make Sure The Disk Is Inserted Before You Click OK." & vbNewLine & "This Will List Information Stored On Your USB Stick Only." & vbNewLine & "There Is No 'Last Modified Time' Information Available!" & vbNewLine & "Are You Sure You Want Continue?"
         Result = MessageBox.Show(MsgToDisplay, "View Characters (Stored On USB Stick)", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
@@ -973,18 +973,18 @@ Public Class Form1
             With Browser
                 .RootFolder = Environment.SpecialFolder.MyComputer
                 .Description = "Click The Drive Letter Of Your USB Stick Below Then Click OK" & vbNewLine & "There is no need to select a folder, the drive letter will do!"
-                If (.ShowDialog = System.Windows.Forms.DialogResult.OK) Then Destl = .SelectedPath.Substring(0, 3)
+                If (.ShowDialog = System.Windows.Forms.DialogResult.OK) Then UsbDrive = .SelectedPath.Substring(0, 3)
             End With
             ' Lists the export folder's characters in Form5 without copying anything.
-            Dim OriginalExportBackup As New DirectoryInfo(Destl & "Diablo II Character Manager Export\")
+            Dim OriginalExportBackup As New DirectoryInfo(UsbDrive & "Diablo II Character Manager Export\")
             If OriginalExportBackup.Exists Then
                 Cursor.Current = Cursors.WaitCursor
                 Form5.ListBox2.Items.Clear()
-                sNextFile = Dir(Destl & "Diablo II Character Manager Export\*.d2s")
+                sNextFile = Dir(UsbDrive & "Diablo II Character Manager Export\*.d2s")
                 If sNextFile = "" Then Form5.ListBox2.Items.Add("(No Characters Found)")
                 Do While sNextFile <> ""
-                    LModified = File.GetLastWriteTime(Destl & "Diablo II Character Manager Export\" & sNextFile)
-                    ChrFile = New BinaryReader(File.Open(Destl & "Diablo II Character Manager Export\" & sNextFile, FileMode.Open, FileAccess.Read))
+                    LModified = File.GetLastWriteTime(UsbDrive & "Diablo II Character Manager Export\" & sNextFile)
+                    ChrFile = New BinaryReader(File.Open(UsbDrive & "Diablo II Character Manager Export\" & sNextFile, FileMode.Open, FileAccess.Read))
                     BytesRead = ChrFile.Read(ByteValues, 0, BlockSize)
                     ChrFile.Close()
                     ChrName = ""
