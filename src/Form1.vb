@@ -679,7 +679,7 @@ Public Class Form1
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         ' The path is quoted so a folder name with spaces reaches Explorer as one argument.
-        Dim p As Process = Process.Start("explorer.exe", """" & InstallPath & """")
+        Process.Start("explorer.exe", """" & InstallPath & """")
     End Sub
 
     Private Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem7.Click
@@ -1548,7 +1548,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
-        Dim p As Process = Process.Start(TeamExePath)
+        Process.Start(TeamExePath)
     End Sub
 
 
